@@ -7,6 +7,7 @@ Imports System.Web.UI.WebControls
 Namespace ASP
 Partial Public Class emr_diagnosis_aspx
     Inherits Global.EMR_Diagnosis
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Private Shared __initialized As Boolean
     Private Shared __stringResource As Object
@@ -394,6 +395,7 @@ Partial Public Class emr_diagnosis_aspx
         __parser.AddParsedSubObject(item1)
         Dim item2 As ListItem = Me.__BuildControl__control19()
         __parser.AddParsedSubObject(item2)
+        BindOwnItems(__ctrl)
         Return __ctrl
     End Function
 
@@ -425,8 +427,16 @@ Partial Public Class emr_diagnosis_aspx
         __parser.AddParsedSubObject(item1)
         Dim item2 As ListItem = Me.__BuildControl__control22()
         __parser.AddParsedSubObject(item2)
+        BindOwnItems(__ctrl)
         Return __ctrl
     End Function
+
+    ' Mono's HtmlSelect drops its options whenever its row is data-bound without a data source (.NET keeps them).
+    Private Shared Sub BindOwnItems(ByVal cmb As HtmlSelect)
+        cmb.DataSource = cmb.Items.Cast(Of ListItem)().ToList()
+        cmb.DataTextField = "Text"
+        cmb.DataValueField = "Value"
+    End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControl__control23() As HtmlInputText
@@ -796,6 +806,7 @@ Partial Public Class emr_diagnosis_aspx
         __parser.AddParsedSubObject(item1)
         Dim item2 As ListItem = Me.__BuildControl__control40()
         __parser.AddParsedSubObject(item2)
+        BindOwnItems(__ctrl)
         Return __ctrl
     End Function
 
@@ -830,6 +841,7 @@ Partial Public Class emr_diagnosis_aspx
         __parser.AddParsedSubObject(item1)
         Dim item2 As ListItem = Me.__BuildControl__control43()
         __parser.AddParsedSubObject(item2)
+        BindOwnItems(__ctrl)
         Return __ctrl
     End Function
 
@@ -2389,6 +2401,8 @@ Partial Public Class emr_diagnosis_aspx
         ' CreateResourceBasedLiteralControl reads from it during building, and
         ' WriteUTF8ResourceString reads from it during rendering.
         Me.SetStringResourcePointer(__stringResource, 0)
+        ' EnableEventValidation="false" in Diagnosis.aspx: Mono asks for the data of POA boxes that are not rendered.
+        Me.EnableEventValidation = False
         Me.__BuildControlTree(Me)
         Me.AddWrappedFileDependencies(__fileDependencies)
         ' This switches on request validation for the request collections. The check happens when

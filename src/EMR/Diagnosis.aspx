@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="Diagnosis.aspx.vb" Inherits="EMR_Diagnosis" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeFile="Diagnosis.aspx.vb" Inherits="EMR_Diagnosis" EnableEventValidation="false" %>
 
 <!DOCTYPE HTML PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
