@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # The Diagnosis page site: ./run.sh start (install what is missing, build, start PostgreSQL and the site),
-# ./run.sh test (start, build and run every test, stop), ./run.sh stop.
+# ./run.sh test (start on a fresh sample database, build and run every test, stop), ./run.sh stop.
 set -euo pipefail
 cd "$(dirname "$0")"
 SITE=http://127.0.0.1:8080
@@ -20,6 +20,9 @@ setup() {
     cp node_modules/jquery-ui/dist/themes/cupertino/jquery-ui.css src/jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css
     cp -r node_modules/jquery-ui/dist/themes/cupertino/images src/jqueryui/css/cupertino/
     pg_ctlcluster $(pg_lsclusters -h | awk 'NR == 1 {print $1, $2}') start 2>/dev/null || true
+    if [ "${1:-}" = fresh ]; then
+        su postgres -c "dropdb --if-exists emr"
+    fi
     if ! su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname = 'emr'\"" | grep -q 1; then
         su postgres -c "psql -qc \"CREATE ROLE emr LOGIN PASSWORD 'emr'\"" 2>/dev/null || true
         su postgres -c "createdb -O emr emr"
@@ -35,7 +38,7 @@ stop() {
 }
 
 start() {
-    setup
+    setup "${1:-}"
     stop
     nohup fastcgi-mono-server4 /applications=/:"$PWD/src/" /socket=tcp:127.0.0.1:9090 >/tmp/emr-diagnosis-mono.log 2>&1 &
     nginx -p "$PWD/" -c hosting/nginx.conf
@@ -51,7 +54,7 @@ case "${1:-}" in
     start) start ;;
     stop) stop ;;
     test)
-        start
+        start fresh
         trap stop EXIT
         dotnet test tests/App.Tests.vbproj -nologo
         ;;

@@ -13,10 +13,11 @@ Namespace Cylaza.Mediware.CAS.Domain
                             "pt", ptNo, "key", opnKey, "do", doCode)
         End Function
 
-        ''' <summary>The other-diagnosis text of the patient's other consultations, newest first.</summary>
+        ''' <summary>The other-diagnosis text of the patient's consultations before that one (all when it is 0), newest first.</summary>
         Public Function LoadPreviousOtherDiag(ByVal ptNo As String, ByVal opnKey As Int64) As DataTable
             Return Db.Query("SELECT c.visit_date AS ""VSD_DATE"", doc.do_name AS ""DOC_NAME"", c.opc_diagn AS ""OPC_DIAGN"" FROM op_consult c" &
                             " JOIN doctor doc ON doc.do_code = c.do_code WHERE c.pt_no = @pt AND c.opn_key <> @key AND COALESCE(c.opc_diagn, '') <> ''" &
+                            " AND c.visit_date <= COALESCE((SELECT visit_date FROM op_consult WHERE opn_key = @key), c.visit_date)" &
                             " ORDER BY c.visit_date DESC, c.opn_key DESC", "pt", ptNo, "key", opnKey)
         End Function
 
