@@ -401,7 +401,7 @@ Partial Class EMR_Diagnosis
                         dtlastdischarge = oDischargeDiagnosis.GetLastDischargeDate(Request("Pt_No"))
                         If dtlastdischarge.Rows.Count > 0 Then
                             Dim dtLastDischargeDateDiagnosis As New DataTable
-                            ModifiedDate = dtDiagnosis.Select("max(VSD_DATE)" & " < '" & visitDate & "'", "").Select(Function(_vsddate) (_vsddate)).ToString
+                            ModifiedDate = dtDiagnosis.Select("VSD_DATE < '" & visitDate & "'", "VSD_DATE desc").Select(Function(_vsddate) CDate(_vsddate("VSD_DATE")).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)).FirstOrDefault
                             oGen.ConvertToDate(ModifiedDate, ComparingDate, "dd/MM/yyyy")
                             oGen.ConvertToDate(dtlastdischarge.Rows(0).Item("DischargeDate"), DischargedDate, "dd/MM/yyyy")
                             If DischargedDate > ComparingDate Then
