@@ -21,7 +21,7 @@ setup() {
     cp -r node_modules/jquery-ui/dist/themes/cupertino/images src/jqueryui/css/cupertino/
     pg_ctlcluster $(pg_lsclusters -h | awk 'NR == 1 {print $1, $2}') start 2>/dev/null || true
     if [ "${1:-}" = fresh ]; then
-        su postgres -c "dropdb --if-exists emr"
+        su postgres -c "dropdb --force --if-exists emr"
     fi
     if ! su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname = 'emr'\"" | grep -q 1; then
         su postgres -c "psql -qc \"CREATE ROLE emr LOGIN PASSWORD 'emr'\"" 2>/dev/null || true
@@ -38,8 +38,8 @@ stop() {
 }
 
 start() {
-    setup "${1:-}"
     stop
+    setup "${1:-}"
     nohup fastcgi-mono-server4 /applications=/:"$PWD/src/" /socket=tcp:127.0.0.1:9090 >/tmp/emr-diagnosis-mono.log 2>&1 &
     nginx -p "$PWD/" -c hosting/nginx.conf
     for _ in $(seq 60); do

@@ -8,16 +8,16 @@ Public Class DataRulesTests
 
     <Fact>
     Public Sub SaveCreatesTheConsultationOfAVisitThatHasNone()
-        Dim visitNo = NewVisit("P1002", "D002", New Date(2026, 12, 20))
+        Dim visitNo = NewVisit("P1001", "D002", New Date(2026, 12, 20))
         Dim bll As New OpConsultBLL
-        Assert.Equal(0L, bll.GetOpConsultation(visitNo, "P1002", "D002", "N").OpnKey)
+        Assert.Equal(0L, bll.GetOpConsultation(visitNo, "P1001", "D002", "N").OpnKey)
 
-        Assert.True(New DiagnosisBLL().Save(New List(Of DiagnosisDto) From {Diagnosis("J02.9", 1, 1)}, Consult(visitNo, "P1002", "D002", "Sore throat"), "", "", "", "", "", 0))
+        Assert.True(New DiagnosisBLL().Save(New List(Of DiagnosisDto) From {Diagnosis("J02.9", 1, 1)}, Consult(visitNo, "P1001", "D002", "Sore throat"), "", "", "", "", "", 0))
 
-        Dim saved = bll.GetOpConsultation(visitNo, "P1002", "D002", "N")
+        Dim saved = bll.GetOpConsultation(visitNo, "P1001", "D002", "N")
         Assert.True(saved.OpnKey > 0)
         Assert.Equal("Sore throat", saved.OtherDiagnosis)
-        Assert.Equal({"J02.9"}, New DiagnosisBLL().LoadDiagnosis("P1002", saved.OpnKey, "D002", "").AsEnumerable().Select(Function(r) r("ICD_CODE").ToString()))
+        Assert.Equal({"J02.9"}, New DiagnosisBLL().LoadDiagnosis("P1001", saved.OpnKey, "D002", "").AsEnumerable().Select(Function(r) r("ICD_CODE").ToString()))
     End Sub
 
     <Fact>

@@ -1,7 +1,6 @@
 Imports System.Net
 Imports System.Net.Http
 Imports System.Text.RegularExpressions
-Imports System.Web
 
 ''' <summary>
 ''' A browser of the started site (./run.sh start): keeps the session cookie, GETs pages and posts the page's form
@@ -18,7 +17,7 @@ Public Class Site
     ''' <summary>Signs in through the sign-in stand-in and opens the Diagnosis page with the query.</summary>
     Public Shared Function Open(ByVal query As String, Optional ByVal mrdVerify As String = "N") As Site
         Dim site As New Site
-        site.Get("/Login.aspx?UserCode=U01&HoCode=H01&UserName=Admin&MRDVerify=" & mrdVerify & "&ReturnUrl=" & HttpUtility.UrlEncode("/EMR/Diagnosis.aspx?" & query))
+        site.Get("/Login.aspx?UserCode=U01&HoCode=H01&UserName=Admin&MRDVerify=" & mrdVerify & "&ReturnUrl=" & Uri.EscapeDataString("/EMR/Diagnosis.aspx?" & query))
         Return site
     End Function
 
@@ -33,7 +32,7 @@ Public Class Site
         For i As Integer = 0 To changes.Length - 2 Step 2
             fields(changes(i)) = changes(i + 1)
         Next
-        Dim action = HttpUtility.HtmlDecode(Regex.Match(Html, "<form[^>]*action=""([^""]*)""").Groups(1).Value)
+        Dim action = WebUtility.HtmlDecode(Regex.Match(Html, "<form[^>]*action=""([^""]*)""").Groups(1).Value)
         Dim content As New FormUrlEncodedContent(fields.Where(Function(f) f.Value IsNot Nothing))
         Return Receive(_client.PostAsync(New Uri(Url, action), content).Result)
     End Function
@@ -54,7 +53,7 @@ Public Class Site
             If chosen IsNot Nothing Then fields(Attribute(sel.Groups(1).Value, "name")) = Attribute(chosen.Value, "value")
         Next
         For Each area As Match In Regex.Matches(Html, "<textarea\b([^>]*)>(.*?)</textarea>", RegexOptions.Singleline)
-            fields(Attribute(area.Groups(1).Value, "name")) = HttpUtility.HtmlDecode(area.Groups(2).Value).TrimStart(ControlChars.Cr).TrimStart(ControlChars.Lf)
+            fields(Attribute(area.Groups(1).Value, "name")) = WebUtility.HtmlDecode(area.Groups(2).Value).TrimStart(ControlChars.Cr).TrimStart(ControlChars.Lf)
         Next
         Return fields
     End Function
@@ -71,7 +70,7 @@ Public Class Site
 
     Private Shared Function Attribute(ByVal tag As String, ByVal name As String) As String
         Dim m = Regex.Match(tag, "\s" & name & "=""([^""]*)""", RegexOptions.IgnoreCase)
-        Return If(m.Success, HttpUtility.HtmlDecode(m.Groups(1).Value), Nothing)
+        Return If(m.Success, WebUtility.HtmlDecode(m.Groups(1).Value), Nothing)
     End Function
 
     Private Function Receive(ByVal response As HttpResponseMessage) As String
