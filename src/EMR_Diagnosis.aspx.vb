@@ -52,6 +52,7 @@ Partial Class EMR_Diagnosis
                 RunScript("$('#btnPrev,#btnSkip,#DivBottomSave').addClass('MRDVF');", True)
                 RunScript("$('#tdverify,#thverify').addClass('MRDVF');", True)
                 Checkrightsverify()
+                CheckMRDRights()
             End If
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
