@@ -3,16 +3,6 @@ Imports System.Text.RegularExpressions
 ''' <summary>The page's other callers: MRD coding, insurance and e-claim, direct bills.</summary>
 Public Class ModesTests
 
-    ''' <summary>Fills the entry row (the repeater's footer) and clicks its add button.</summary>
-    Private Function AddFromEntryRow(ByVal page As Site, ByVal footer As String, ByVal description As String, ByVal code As String, ByVal level As String, ByVal ParamArray more() As String) As String
-        Return page.PostBack("", {footer & "txtDiagnosis", description, footer & "txtICD", code, footer & "cmbLevel", level, footer & "cmbType", "Final",
-                                  footer & "imgAdd.x", "4", footer & "imgAdd.y", "4"}.Concat(more).ToArray())
-    End Function
-
-    Private Function Codes(ByVal html As String, ByVal list As String) As List(Of String)
-        Return Regex.Matches(html, "name=""" & list & "\$ctl\d+\$txtICD""[^>]*type=""hidden"" value=""([^""]*)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
-    End Function
-
     <Fact>
     Public Sub MrdCodingVerifiesWithinTheUsersRights()
         Dim visitNo = NewVisit("P1001", "D001", New Date(2027, 1, 15))
@@ -24,7 +14,7 @@ Public Class ModesTests
         Assert.Contains("10/11/2026", previous)
         Assert.DoesNotContain("01/10/2026", previous)
 
-        AddFromEntryRow(page, "rptItemSelection$ctl01$", "Headache", "R51", "Principal", "rptItemSelection$ctl01$Chkverify", "on")
+        page.AddFromEntryRow("rptItemSelection$ctl01$", "Headache", "R51", "Principal", "rptItemSelection$ctl01$Chkverify", "on")
         page.PostBack("btSave")
         Assert.Contains("ShowSuccess();", page.Html)
         Assert.Equal("U01", TestData.Execute("SELECT d.verify_uscode FROM op_diagnosis d JOIN op_consult c ON c.opn_key = d.opn_key" &
@@ -39,10 +29,10 @@ Public Class ModesTests
         Dim visitNo = NewVisit("P1001", "D002", New Date(2026, 12, 19))
         Dim page = Site.Open("pt_no=P1001&VisitNo=" & visitNo & "&DoCode=D002&VisitDate=19/12/2026&CallFrom=InsuranceDL&Module=OP&ModuleNo=9")
         Dim footer = "rptItemSelection$ctl01$"
-        AddFromEntryRow(page, footer, "Headache", "R51", "Secondary", footer & "txtPOA", "Q- Queried")
+        page.AddFromEntryRow(footer, "Headache", "R51", "Secondary", footer & "txtPOA", "Q- Queried")
         Assert.Contains("ShowError('Warning','Invalid POA. Please enter valid POA.');", page.Html)
-        AddFromEntryRow(page, footer, "Headache", "R51", "Secondary", footer & "txtPOA", "Y- Yes", footer & "hdnPACode", "Y", footer & "hdntxtPOA", "Yes")
-        Assert.Equal({"R51"}, Codes(page.Html, "rptItemSelection"))
+        page.AddFromEntryRow(footer, "Headache", "R51", "Secondary", footer & "txtPOA", "Y- Yes", footer & "hdnPACode", "Y", footer & "hdntxtPOA", "Yes")
+        Assert.Equal({"R51"}, page.Codes("rptItemSelection"))
         page.PostBack("btSave", "txtComplaintsEntry", "Throbbing headache", "hdnChkSaveComplaints", "1")
         Assert.Contains("ShowError('Warning','Cannot save without a principal diagnosis selected')", page.Html)
 
@@ -58,17 +48,17 @@ Public Class ModesTests
     <Fact>
     Public Sub ADirectBillsDiagnosesAreStoredForTheBill()
         Dim bill = "pt_no=P1001&DoCode=D001&BillType=Direct&Module=LAB&ModuleNo=M100&CallFrom=InsuranceDL&BillNo="
-        Assert.Equal({"I10"}, Codes(Site.Open(bill & "B500&BillDate=25/11/2026").Html, "rptItemSelection"))
+        Assert.Equal({"I10"}, Site.Open(bill & "B500&BillDate=25/11/2026").Codes("rptItemSelection"))
 
         Dim billNo = "TB" & Guid.NewGuid().ToString("N").Substring(0, 10)
         Dim page = Site.Open(bill & billNo & "&BillDate=26/11/2026")
-        Dim offered = Codes(page.Html, "rptPrevDiagnosis")
+        Dim offered = page.Codes("rptPrevDiagnosis")
         Assert.Contains("E11.9", offered)
         Assert.Contains("J06.9", offered)
         Dim footer = "rptItemSelection$ctl01$"
-        AddFromEntryRow(page, footer, "Low back pain", "M54.5", "Principal", footer & "txtPOA", "N- No", footer & "hdnPACode", "N", footer & "hdntxtPOA", "No")
+        page.AddFromEntryRow(footer, "Low back pain", "M54.5", "Principal", footer & "txtPOA", "N- No", footer & "hdnPACode", "N", footer & "hdntxtPOA", "No")
         page.PostBack("btSave")
         Assert.Contains("ShowError('Info','Data Saved');", page.Html)
-        Assert.Equal({"M54.5"}, Codes(Site.Open(bill & billNo & "&BillDate=26/11/2026").Html, "rptItemSelection"))
+        Assert.Equal({"M54.5"}, Site.Open(bill & billNo & "&BillDate=26/11/2026").Codes("rptItemSelection"))
     End Sub
 End Class

@@ -1,26 +1,13 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>The outpatient jobs of the page, through the started site as a doctor uses it.</summary>
 Public Class OutpatientJobsTests
     Private Const Visit3 As String = "pt_no=P1001&VisitNo=V3&DoCode=D001&VisitDate=15/12/2026"
-    Private Const Footer As String = "rptItemSelection$ctl03$"
-
-    ''' <summary>Fills the entry row under the two rows of V3 and clicks its add button.</summary>
-    Private Function AddFromEntryRow(ByVal page As Site, ByVal description As String, ByVal code As String, ByVal level As String, Optional ByVal footerRow As String = Footer) As String
-        Return page.PostBack("", footerRow & "txtDiagnosis", description, footerRow & "txtICD", code, footerRow & "cmbLevel", level,
-                             footerRow & "cmbType", "Final", footerRow & "imgAdd.x", "4", footerRow & "imgAdd.y", "4")
-    End Function
-
-    ''' <summary>The ICD codes of the rows of the list, in page order.</summary>
-    Private Function Codes(ByVal page As Site, ByVal list As String) As List(Of String)
-        Return Regex.Matches(page.Html, "name=""" & list & "\$ctl\d+\$txtICD""[^>]*type=""hidden"" value=""([^""]*)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
-    End Function
+    Private Const EntryRow As String = "rptItemSelection$ctl03$"
 
     <Fact>
     Public Sub OpeningAVisitFollowsItsHistory()
         Dim closed = Site.Open("pt_no=P1001&VisitNo=V1&DoCode=D001&VisitDate=01/10/2026")
         Assert.Contains("$('#DivPrevDiag').html('Last Discharge Diagnosis')", closed.Html)
-        Assert.Equal({"N39.0", "R50.9"}, Codes(closed, "rptPrevDiagnosis"))
+        Assert.Equal({"N39.0", "R50.9"}, closed.Codes("rptPrevDiagnosis"))
         Assert.Contains("$('input, select,  textarea, #btnRepeatSelected, #btnRepeatAll').attr('disabled','disabled')", closed.Html)
         Assert.Contains("Mild dizziness on standing</textarea>", closed.Html)
 
@@ -41,29 +28,29 @@ Public Class OutpatientJobsTests
     <Fact>
     Public Sub AddingFromTheEntryRowKeepsTheRules()
         Dim page = Site.Open(Visit3)
-        AddFromEntryRow(page, "Essential (primary) hypertension", "I10", "Secondary")
-        Assert.Equal({"J06.9", "R50.9", "I10"}, Codes(page, "rptItemSelection"))
+        page.AddFromEntryRow(EntryRow, "Essential (primary) hypertension", "I10", "Secondary")
+        Assert.Equal({"J06.9", "R50.9", "I10"}, page.Codes("rptItemSelection"))
         Assert.Contains("data-icdcode=""I10"" data-ver="""" data-fav=""1""", page.Html)
         Assert.Equal("2", page.Selected("rptItemSelection$ctl03$cmbLevel"))
 
-        Dim footer = "rptItemSelection$ctl04$"
-        AddFromEntryRow(page, "Headache", "", "Secondary", footer)
+        Dim nextEntryRow = "rptItemSelection$ctl04$"
+        page.AddFromEntryRow(nextEntryRow, "Headache", "", "Secondary")
         Assert.Contains("ShowError('Warning','Invalid ICD. Please enter valid ICD.');", page.Html)
-        AddFromEntryRow(page, "Fever, unspecified", "R50.9", "Secondary", footer)
+        page.AddFromEntryRow(nextEntryRow, "Fever, unspecified", "R50.9", "Secondary")
         Assert.Contains("ShowError('Warning','Diagnosis already added');", page.Html)
-        AddFromEntryRow(page, "Headache", "R51", "Principal", footer)
+        page.AddFromEntryRow(nextEntryRow, "Headache", "R51", "Principal")
         Assert.Contains("ShowError('Warning','You can choose only one diagnosis as Principal');", page.Html)
-        Assert.Equal(3, Codes(page, "rptItemSelection").Count)
+        Assert.Equal(3, page.Codes("rptItemSelection").Count)
     End Sub
 
     <Fact>
     Public Sub AnExcludedIcdIsAddedOnlyAfterYes()
         Dim page = Site.Open(Visit3)
-        AddFromEntryRow(page, "Dermatitis, unspecified", "L30.9", "Secondary")
+        page.AddFromEntryRow(EntryRow, "Dermatitis, unspecified", "L30.9", "Secondary")
         Assert.Contains("ShowExcludedICDValidate('L30.9 : Dermatitis, unspecified')", page.Html)
-        Assert.Equal(2, Codes(page, "rptItemSelection").Count)
+        Assert.Equal(2, page.Codes("rptItemSelection").Count)
         page.PostBack("btnAddExcludedMeds")
-        Assert.Equal({"J06.9", "R50.9", "L30.9"}, Codes(page, "rptItemSelection"))
+        Assert.Equal({"J06.9", "R50.9", "L30.9"}, page.Codes("rptItemSelection"))
         Assert.Contains("title='Excluded ICD'", page.Html)
     End Sub
 
@@ -71,7 +58,7 @@ Public Class OutpatientJobsTests
     Public Sub DeletingARowLeavesTheOthers()
         Dim page = Site.Open(Visit3)
         page.PostBack("", "rptItemSelection$ctl01$imgDelete.x", "3", "rptItemSelection$ctl01$imgDelete.y", "3")
-        Assert.Equal({"R50.9"}, Codes(page, "rptItemSelection"))
+        Assert.Equal({"R50.9"}, page.Codes("rptItemSelection"))
     End Sub
 
     <Fact>
@@ -80,30 +67,30 @@ Public Class OutpatientJobsTests
         page.PostBack("btnRepeatSelected")
         Assert.Contains("ShowError('Warning','Please select atleast one item to add')", page.Html)
         page.PostBack("btnRepeatSelected", "rptPrevDiagnosis$ctl02$chkSelect", "on")
-        Assert.Equal({"J06.9", "R50.9", "E78.5"}, Codes(page, "rptItemSelection"))
+        Assert.Equal({"J06.9", "R50.9", "E78.5"}, page.Codes("rptItemSelection"))
         page.PostBack("btnRepeatSelected", "rptPrevDiagnosis$ctl02$chkSelect", "on")
         Assert.Contains("ShowError('Warning','Diagnosis already added')", page.Html)
         page.PostBack("btnRepeatAll")
-        Assert.Equal({"J06.9", "R50.9", "E78.5", "I10", "E11.9"}, Codes(page, "rptItemSelection"))
+        Assert.Equal({"J06.9", "R50.9", "E78.5", "I10", "E11.9"}, page.Codes("rptItemSelection"))
     End Sub
 
     <Fact>
     Public Sub TheDischargeButtonSwitchesThePreviousList()
         Dim page = Site.Open(Visit3)
         page.PostBack("btnDsDiag")
-        Assert.Equal({"N39.0", "R50.9"}, Codes(page, "rptPrevDiagnosis"))
+        Assert.Equal({"N39.0", "R50.9"}, page.Codes("rptPrevDiagnosis"))
         Assert.Contains("Previous Diagnosis</button>", page.Html)
         page.PostBack("btnDsDiag")
-        Assert.Equal({"I10", "E78.5", "I10", "E11.9"}, Codes(page, "rptPrevDiagnosis"))
+        Assert.Equal({"I10", "E78.5", "I10", "E11.9"}, page.Codes("rptPrevDiagnosis"))
     End Sub
 
     <Fact>
     Public Sub AFreeFollowUpOffersTheLastVisitsDiagnoses()
         Dim page = Site.Open("pt_no=P1002&VisitNo=V6&DoCode=D002&VisitDate=15/12/2026")
         Assert.Contains("LoadFollowupDiagnosis();", page.Html)
-        Assert.Equal({"K21.9", "R51"}, Codes(page, "rptfollowup"))
+        Assert.Equal({"K21.9", "R51"}, page.Codes("rptfollowup"))
         page.PostBack("btSelect", "rptfollowup$ctl02$chkSelect", "on")
-        Assert.Equal({"R51"}, Codes(page, "rptItemSelection"))
+        Assert.Equal({"R51"}, page.Codes("rptItemSelection"))
     End Sub
 
     <Fact>
@@ -113,7 +100,7 @@ Public Class OutpatientJobsTests
         page.PostBack("btSave")
         Assert.Contains("ShowError('Warning','No Data to Save')", page.Html)
 
-        AddFromEntryRow(page, "Headache", "R51", "Secondary", "rptItemSelection$ctl01$")
+        page.AddFromEntryRow("rptItemSelection$ctl01$", "Headache", "R51", "Secondary")
         page.PostBack("btSave")
         Assert.Contains("ShowError('Warning','Cannot save without a principal diagnosis selected')", page.Html)
 

@@ -63,6 +63,17 @@ Public Class Site
         Return Regex.Matches(Html, "name=""([^""]*" & Regex.Escape(suffix) & ")""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).Distinct().ToList()
     End Function
 
+    ''' <summary>Fills the entry row (the footer of rptItemSelection, e.g. "rptItemSelection$ctl03$") and clicks its add button.</summary>
+    Public Function AddFromEntryRow(ByVal footer As String, ByVal description As String, ByVal code As String, ByVal level As String, ByVal ParamArray more() As String) As String
+        Return PostBack("", {footer & "txtDiagnosis", description, footer & "txtICD", code, footer & "cmbLevel", level, footer & "cmbType", "Final",
+                             footer & "imgAdd.x", "4", footer & "imgAdd.y", "4"}.Concat(more).ToArray())
+    End Function
+
+    ''' <summary>The ICD codes of the rows of the repeater, in page order.</summary>
+    Public Function Codes(ByVal repeater As String) As List(Of String)
+        Return Regex.Matches(Html, "name=""" & repeater & "\$ctl\d+\$txtICD""[^>]*type=""hidden"" value=""([^""]*)""").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+    End Function
+
     ''' <summary>The value of the select's selected option.</summary>
     Public Function Selected(ByVal name As String) As String
         Return FormFields()(name)
