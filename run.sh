@@ -7,7 +7,7 @@ SITE=http://127.0.0.1:8080
 
 setup() {
     local need=""
-    for p in mono-complete mono-fastcgi-server4 nginx-light postgresql; do
+    for p in mono-complete mono-fastcgi-server4 nginx-light postgresql curl; do
         dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
     done
     if [ -n "$need" ]; then
