@@ -55,6 +55,7 @@ Public Class ModesTests
         Dim offered = page.Codes("rptPrevDiagnosis")
         Assert.Contains("E11.9", offered)
         Assert.Contains("J06.9", offered)
+        Assert.Matches("<th style='[^']*display:none;[^']*'[^>]*>Doctor", page.Html)
         Dim footer = "rptItemSelection$ctl01$"
         page.AddFromEntryRow(footer, "Low back pain", "M54.5", "Principal", footer & "txtPOA", "N- No", footer & "hdnPACode", "N", footer & "hdntxtPOA", "No")
         page.PostBack("btSave")

@@ -1227,9 +1227,9 @@ Partial Public Class emr_diagnosis_aspx
     Private Sub __Render__control57(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
         Me.WriteUTF8ResourceString(__w, 45453, 697, True)
         ' Both branches write a Doctor heading, so the number of columns does not depend on
-        ' BillType. For "Direct", the matching item cell at 1707 is hidden.
+        ' BillType. For "Direct", it is hidden with the matching item cell at 1707.
         If Request("BillType") = "Direct" Then
-            __w.Write(vbCrLf & "                                                <th style='width: 15%;' align=""left"" style=""display:none;"">Doctor              " & vbCrLf & "                                                </th>" & vbCrLf & "                                                ")
+            __w.Write(vbCrLf & "                                                <th style='width: 15%; display:none;' align=""left"">Doctor              " & vbCrLf & "                                                </th>" & vbCrLf & "                                                ")
         Else
             __w.Write(vbCrLf & "                                                <th  style='width: 15%;' align=""left"">Doctor" & vbCrLf & "                                                </th>" & vbCrLf & "                                                ")
         End If
