@@ -263,7 +263,7 @@ Partial Class EMR_Diagnosis
             Dim CallFrom As String = ""
             Dim ModifiedDate As String = ""
             Dim dtLastDischargeDiagnosis As New DataTable
-            Dim PrincipleicdCount As Integer = 0
+            Dim itemSlno As Integer = 0
             Dim slno As Integer = 0
             Dim ComparingDate As Date
             Dim DischargedDate As Date
@@ -282,21 +282,21 @@ Partial Class EMR_Diagnosis
                 loadPrevOtherDiagnosis(oOpConsultDto.OpnKey)
 
                 Dim module1 As String
-                Dim modulename As String
+                Dim moduleNumber As String
                 Dim BillNo As String
 
                 If Request("BillType") = "Direct" Then
                     module1 = Request("Module").ToString()
-                    modulename = Request("ModuleNo").ToString()
+                    moduleNumber = Request("ModuleNo").ToString()
                     BillNo = Request("BillNo").ToString()
-                    dtDiagnosis = oDiagBLL.LoadDirectICD(Request("pt_no"), Request("DoCode"), module1, modulename, BillNo)
+                    dtDiagnosis = oDiagBLL.LoadDirectICD(Request("pt_no"), Request("DoCode"), module1, moduleNumber, BillNo)
                     dtDiagnosis.Columns.Add("Slno")
                     dtDiagnosis.Columns.Add("PAC_DESCALL")
 
 
                     For Each drICDLevel In dtDiagnosis.Rows
-                        PrincipleicdCount = PrincipleicdCount + 1
-                        drICDLevel("Slno") = PrincipleicdCount
+                        itemSlno = itemSlno + 1
+                        drICDLevel("Slno") = itemSlno
 
                         If drICDLevel("ICD_LEVEL") = 1 Then
                             PDCount = PDCount + 1
@@ -306,7 +306,7 @@ Partial Class EMR_Diagnosis
                     rptItemSelection.DataSource = dtDiagnosis
                     rptItemSelection.DataBind()
 
-                    dtPrevDiag = oDiagBLL.LoadPreviousDirectICD(Request("pt_no"), Request("DoCode"), modulename, BillNo)
+                    dtPrevDiag = oDiagBLL.LoadPreviousDirectICD(Request("pt_no"), Request("DoCode"), moduleNumber, BillNo)
 
                     dtPrevDiag.Columns.Add("DoctorName")
                     dtPrevDiag.Columns.Add("Slno")
@@ -340,8 +340,8 @@ Partial Class EMR_Diagnosis
 
                     If oOpConsultDto.OpnKey > 0 Then
                         For Each drICDLevel In dtDiagnosis.Select("OPN_KEY=" + CStr(oOpConsultDto.OpnKey), "ICD_LEVEL asc")
-                            PrincipleicdCount = PrincipleicdCount + 1
-                            drICDLevel("Slno") = PrincipleicdCount
+                            itemSlno = itemSlno + 1
+                            drICDLevel("Slno") = itemSlno
 
                             If drICDLevel("ICD_LEVEL") = 1 Then
                                 PDCount = PDCount + 1
@@ -433,9 +433,9 @@ Partial Class EMR_Diagnosis
                     hidOtherDiagExist.Value = "Y"
                     txtOtherDiagnosis.Value = oOpConsultDto.OtherDiagnosis
                 ElseIf (hdnDispPrevOtherDiag.Value = "Y" And rptItemSelection.Items.Count = 0) Then
-                    Dim oOpConsultDto1 = New Cylaza.Mediware.CAS.Core.OpConsultDto
-                    oOpConsultDto1 = oBLL.GetOpConsultation(Request("VisitNo"), Request("pt_no"), Request("DoCode"), "Y")
-                    txtOtherDiagnosis.Value = oOpConsultDto1.OtherDiagnosis
+                    Dim oPrevOpConsultDto = New Cylaza.Mediware.CAS.Core.OpConsultDto
+                    oPrevOpConsultDto = oBLL.GetOpConsultation(Request("VisitNo"), Request("pt_no"), Request("DoCode"), "Y")
+                    txtOtherDiagnosis.Value = oPrevOpConsultDto.OtherDiagnosis
                 End If
 
                 If (Request("CallFrom") = "InsuranceDL" Or Request("CallFrom") = "EclaimDL") And Request("BillType") <> "Direct" Then
@@ -468,8 +468,8 @@ Partial Class EMR_Diagnosis
                 End If
 
                 If PDCount >= 1 Then
-                    Dim rptvarying As HtmlSelect = rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Controls(0).FindControl("cmbLevel")
-                    rptvarying.SelectedIndex = 1
+                    Dim cmbFooterLevel As HtmlSelect = rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Controls(0).FindControl("cmbLevel")
+                    cmbFooterLevel.SelectedIndex = 1
 
                 End If
             Catch ex As Exception
@@ -676,8 +676,8 @@ Partial Class EMR_Diagnosis
                         rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Focus()
                     End If
                     If principalCount >= 1 Then
-                        Dim rptvarying As HtmlSelect = rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Controls(0).FindControl("cmbLevel")
-                        rptvarying.SelectedIndex = 1
+                        Dim cmbFooterLevel As HtmlSelect = rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Controls(0).FindControl("cmbLevel")
+                        cmbFooterLevel.SelectedIndex = 1
 
                     End If
                     Me.ViewState("Added") = "Y"
@@ -734,8 +734,8 @@ Partial Class EMR_Diagnosis
                     rptItemSelection.DataSource = dt
                     rptItemSelection.DataBind()
                     If principalCount >= 1 Then
-                        Dim rptvarying As HtmlSelect = rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Controls(0).FindControl("cmbLevel")
-                        rptvarying.SelectedIndex = 1
+                        Dim cmbFooterLevel As HtmlSelect = rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Controls(0).FindControl("cmbLevel")
+                        cmbFooterLevel.SelectedIndex = 1
 
                     End If
                     If Request("CallFrom") <> "ER" Then
@@ -778,7 +778,7 @@ Partial Class EMR_Diagnosis
             Dim CallFrom As String = ""
             Dim ComplaintsEntry As String = ""
             Dim Bdate As String = ""
-            Dim Billtype As String = ""
+            Dim BillNo As String = ""
             Dim principalCount As Integer = 0
             If rptItemSelection.Items.Count <> 0 AndAlso Not PrincipleDiagnosisIfDoctorSettingsDiagnosisMandatory() Then
                 RunScript("ShowError('Warning','Cannot save without a principal diagnosis selected');", False)
@@ -844,7 +844,7 @@ Partial Class EMR_Diagnosis
             If Request("BillType") = "Direct" Then
                 Module1 = Request("Module").ToString()
                 moduleNumber = Request("ModuleNo").ToString()
-                Billtype = Request("BillNo").ToString()
+                BillNo = Request("BillNo").ToString()
                 Bdate = Request("BillDate").ToString()
                 oOpConsultDto.DoctorCode = Request("DoCode")
                 oOpConsultDto.PatientNo = Request("pt_no")
@@ -856,7 +856,7 @@ Partial Class EMR_Diagnosis
                     oOpConsultDto.MonthAge = Dtage.Rows(0).Item("PTN_MONTHAGE")
                     oOpConsultDto.YearAge = Dtage.Rows(0).Item("PTN_YEARAGE")
                 End If
-                If oDiagBLL.SaveDirectICD(ICDList, oOpConsultDto, Module1, moduleNumber, Billtype, Bdate) Then
+                If oDiagBLL.SaveDirectICD(ICDList, oOpConsultDto, Module1, moduleNumber, BillNo, Bdate) Then
                     If Request("CallFrom") = "InsuranceDL" Or Request("CallFrom") = "EclaimDL" Then
                         RunScript("ShowError('Info','Data Saved');", False)
                         RunScript("load();", True)
@@ -1069,8 +1069,8 @@ Partial Class EMR_Diagnosis
         Dim oDT As New DataTable
         Dim oMRD As New MRDBLL
         Dim nAdd, nDelete, nEdit As Integer
-        Dim firstname As String
-        firstname = ""
+        Dim script As String
+        script = ""
 
         Try
             nAdd = 0
@@ -1082,8 +1082,8 @@ Partial Class EMR_Diagnosis
                 nEdit = Convert.ToInt32(oDT.Rows(0)("NEDIT"))
                 nDelete = Convert.ToInt32(oDT.Rows(0)("NDELETE"))
                 If nAdd = 0 Or nEdit = 0 Or nDelete = 0 Then
-                    firstname = "ApplyMRDRights(" & nAdd & "," & nEdit & "," & nDelete & ")"
-                    RunScript(firstname, True)
+                    script = "ApplyMRDRights(" & nAdd & "," & nEdit & "," & nDelete & ")"
+                    RunScript(script, True)
                 End If
 
             End If
