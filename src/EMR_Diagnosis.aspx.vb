@@ -13,8 +13,7 @@ Partial Class EMR_Diagnosis
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Dim objGenFun1 As New GenFunction
-            objGenFun1.CheckSession()
+            _genFun.CheckSession()
             If Not IsPostBack Then
                 If Request("CallFrom") = "InsuranceDL" Or Request("CallFrom") = "EclaimDL" Then
                     RunScript("$('#Diagnosis').css('margin-top','-1.5%');", True)
@@ -105,9 +104,6 @@ Partial Class EMR_Diagnosis
                 If CType(rptItemSelection.Items(j).FindControl("txtPOA"), HtmlInputText).Value <> "" Then
                     Dim oDTPOA = New DataTable
                     Dim oPOA As New POAMasterBLL
-                    Dim POACode As String = ""
-                    Dim POADesc As String = ""
-                    POACode = CType(rptItemSelection.Items(j).FindControl("txtPOA"), HtmlInputText).Value
 
                     Dim POACODEVALID As String = ""
                     Dim POADescVALID As String = ""
@@ -498,8 +494,6 @@ Partial Class EMR_Diagnosis
             Me.ViewState("Added") = ""
             Select Case e.CommandName
                 Case "AddRow"               'Add a blank row
-                    Dim ptdiagnosis As Repeater
-                    ptdiagnosis = rptItemSelection
                     dt.Columns.Add("SlNo")
                     dt.Columns.Add("ICD_DESC")
                     dt.Columns.Add("ICD_CODE")
@@ -517,14 +511,14 @@ Partial Class EMR_Diagnosis
                         row = dt.NewRow
                         SlNo = SlNo + 1
                         row("SlNo") = SlNo
-                        row("ICD_DESC") = CType(ptdiagnosis.Items(j).FindControl("txtDiagnosis"), HtmlInputHidden).Value
-                        row("ICD_CODE") = CType(ptdiagnosis.Items(j).FindControl("txtICD"), HtmlInputHidden).Value
-                        row("ICD_LEVEL") = CType(ptdiagnosis.Items(j).FindControl("cmbLevel"), HtmlSelect).Value
-                        row("ICD_TYPE") = CType(ptdiagnosis.Items(j).FindControl("cmbType"), HtmlSelect).Value
-                        row("ICD_VERSION") = CType(ptdiagnosis.Items(j).FindControl("txtIcdVersion"), HtmlInputHidden).Value
-                        row("IcdExcluded") = CType(ptdiagnosis.Items(j).FindControl("hdnICDExcluded"), HtmlInputHidden).Value
+                        row("ICD_DESC") = CType(rptItemSelection.Items(j).FindControl("txtDiagnosis"), HtmlInputHidden).Value
+                        row("ICD_CODE") = CType(rptItemSelection.Items(j).FindControl("txtICD"), HtmlInputHidden).Value
+                        row("ICD_LEVEL") = CType(rptItemSelection.Items(j).FindControl("cmbLevel"), HtmlSelect).Value
+                        row("ICD_TYPE") = CType(rptItemSelection.Items(j).FindControl("cmbType"), HtmlSelect).Value
+                        row("ICD_VERSION") = CType(rptItemSelection.Items(j).FindControl("txtIcdVersion"), HtmlInputHidden).Value
+                        row("IcdExcluded") = CType(rptItemSelection.Items(j).FindControl("hdnICDExcluded"), HtmlInputHidden).Value
                         'Added favorites flag
-                        Dim oImgFav = CType(ptdiagnosis.Items(j).FindControl("imgFav"), HtmlImage)
+                        Dim oImgFav = CType(rptItemSelection.Items(j).FindControl("imgFav"), HtmlImage)
                         If Not IsNothing(oImgFav.Attributes("data-fav")) And oImgFav.Attributes("data-fav").Trim = "1" Then
                             row("Favourite") = "Y"
                         Else
@@ -533,22 +527,19 @@ Partial Class EMR_Diagnosis
                         If row("ICD_LEVEL") = 1 Then
                             principalCount = principalCount + 1
                         End If
-                        If CType(ptdiagnosis.Items(j).FindControl("Chkverify"), HtmlInputCheckBox).Checked = True Then
+                        If CType(rptItemSelection.Items(j).FindControl("Chkverify"), HtmlInputCheckBox).Checked = True Then
                             row("OPC_VERIFY") = "Y"
                         Else
                             row("OPC_VERIFY") = "N"
                         End If
                         If principalCount > 1 Then
                             RunScript("ShowError('Warning','You can choose only one diagnosis as Principal');", False)
-                            CType(ptdiagnosis.Items(j).FindControl("cmbLevel"), HtmlSelect).Focus()
+                            CType(rptItemSelection.Items(j).FindControl("cmbLevel"), HtmlSelect).Focus()
                             Exit Sub
                         End If
                         If CType(rptItemSelection.Items(j).FindControl("txtPOA"), HtmlInputText).Value <> "" Then
                             Dim oDTPOA = New DataTable
                             Dim oPOA As New POAMasterBLL
-                            Dim POACode As String = ""
-                            Dim POADesc As String = ""
-                            POACode = CType(rptItemSelection.Items(j).FindControl("txtPOA"), HtmlInputText).Value
                             oDTPOA = oPOA.GetPOAByPACODE(CType(rptItemSelection.Items(j).FindControl("hdnPACode"), HtmlInputHidden).Value)
                             If oDTPOA.Rows.Count > 0 Then
                                 row("PA_CODE") = CType(rptItemSelection.Items(j).FindControl("hdnPACode"), HtmlInputHidden).Value
@@ -563,7 +554,6 @@ Partial Class EMR_Diagnosis
 
                         dt.Rows.Add(row)
                     Next
-                    ptdiagnosis = Nothing
                     Dim LastOne As System.Web.UI.Control
                     LastOne = rptItemSelection.Controls(rptItemSelection.Controls.Count - 1).Controls(0)
                     If oDiagBLL.CheckIfExcludedICD(CType(LastOne.FindControl("txtICD"), HtmlInputText).Value, Request("pt_no"), Request("VisitNo"), Request("DoCode"), "OP") Then
@@ -684,8 +674,6 @@ Partial Class EMR_Diagnosis
                     hidDiagCount.Value = CStr(rptItemSelection.Items.Count)
                 Case "DeleteRow"            'Delete a row
 
-                    Dim p As Repeater
-                    p = rptItemSelection
                     dt.Columns.Add("SlNo")
                     dt.Columns.Add("ICD_DESC")
                     dt.Columns.Add("ICD_CODE")
@@ -699,37 +687,36 @@ Partial Class EMR_Diagnosis
                     dt.Columns.Add("PAC_DESC")
                     dt.Columns.Add("PAC_DESCALL")
                     For j As Integer = 0 To rptItemSelection.Items.Count - 1
-                        If e.CommandArgument <> CType(p.Items(j).FindControl("txtICD"), HtmlInputHidden).Value Then
+                        If e.CommandArgument <> CType(rptItemSelection.Items(j).FindControl("txtICD"), HtmlInputHidden).Value Then
                             row = dt.NewRow
                             SlNo = SlNo + 1
                             row("SlNo") = SlNo
-                            row("ICD_DESC") = CType(p.Items(j).FindControl("txtDiagnosis"), HtmlInputHidden).Value
-                            row("ICD_CODE") = CType(p.Items(j).FindControl("txtICD"), HtmlInputHidden).Value
-                            row("ICD_LEVEL") = CType(p.Items(j).FindControl("txtLevel"), HtmlInputHidden).Value
+                            row("ICD_DESC") = CType(rptItemSelection.Items(j).FindControl("txtDiagnosis"), HtmlInputHidden).Value
+                            row("ICD_CODE") = CType(rptItemSelection.Items(j).FindControl("txtICD"), HtmlInputHidden).Value
+                            row("ICD_LEVEL") = CType(rptItemSelection.Items(j).FindControl("txtLevel"), HtmlInputHidden).Value
                             If row("ICD_LEVEL") = 1 Then
                                 principalCount = principalCount + 1
                             End If
-                            row("ICD_TYPE") = CType(p.Items(j).FindControl("txtType"), HtmlInputHidden).Value
-                            row("ICD_VERSION") = CType(p.Items(j).FindControl("txtIcdVersion"), HtmlInputHidden).Value
-                            Dim oImgFav = CType(p.Items(j).FindControl("imgFav"), HtmlImage)
+                            row("ICD_TYPE") = CType(rptItemSelection.Items(j).FindControl("txtType"), HtmlInputHidden).Value
+                            row("ICD_VERSION") = CType(rptItemSelection.Items(j).FindControl("txtIcdVersion"), HtmlInputHidden).Value
+                            Dim oImgFav = CType(rptItemSelection.Items(j).FindControl("imgFav"), HtmlImage)
                             If Not IsNothing(oImgFav.Attributes("data-fav")) And oImgFav.Attributes("data-fav").Trim = "1" Then
                                 row("Favourite") = "Y"
                             Else
                                 row("Favourite") = "N"
                             End If
-                            If CType(p.Items(j).FindControl("Chkverify"), HtmlInputCheckBox).Checked = True Then
+                            If CType(rptItemSelection.Items(j).FindControl("Chkverify"), HtmlInputCheckBox).Checked = True Then
                                 row("OPC_VERIFY") = "Y"
                             Else
                                 row("OPC_VERIFY") = "N"
                             End If
-                            row("IcdExcluded") = CType(p.Items(j).FindControl("hdnICDExcluded"), HtmlInputHidden).Value
-                            row("PA_CODE") = CType(p.Items(j).FindControl("hdnPACode"), HtmlInputHidden).Value
-                            row("PAC_DESCALL") = CType(p.Items(j).FindControl("txtPOA"), HtmlInputText).Value
-                            row("PAC_DESC") = CType(p.Items(j).FindControl("hdntxtPOA"), HtmlInputHidden).Value
+                            row("IcdExcluded") = CType(rptItemSelection.Items(j).FindControl("hdnICDExcluded"), HtmlInputHidden).Value
+                            row("PA_CODE") = CType(rptItemSelection.Items(j).FindControl("hdnPACode"), HtmlInputHidden).Value
+                            row("PAC_DESCALL") = CType(rptItemSelection.Items(j).FindControl("txtPOA"), HtmlInputText).Value
+                            row("PAC_DESC") = CType(rptItemSelection.Items(j).FindControl("hdntxtPOA"), HtmlInputHidden).Value
                             dt.Rows.Add(row)
                         End If
                     Next
-                    p = Nothing
                     dt.AcceptChanges()
                     rptItemSelection.DataSource = dt
                     rptItemSelection.DataBind()
@@ -923,8 +910,7 @@ Partial Class EMR_Diagnosis
                         If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                             If Not ((Not IsDBNull(dt.Rows(0).Item("VSC_STATUS")) And Not IsDBNull(dt.Rows(0).Item("RECONSULT"))) AndAlso ((dt.Rows(0).Item("VSC_STATUS") = "C") AndAlso (dt.Rows(0).Item("RECONSULT") = "Y"))) Then
 
-                                Dim oOpConsultBLL1 As New Cylaza.Mediware.CAS.Domain.OpConsultBLL
-                                If Not oOpConsultBLL1.ChangeReconsultStatus(Request("VisitNo"), Request("Docode")) Then
+                                If Not oOpConsultBLL.ChangeReconsultStatus(Request("VisitNo"), Request("Docode")) Then
                                     RunScript("ShowError('Error','Unable to update visit status');", False)
                                 End If
                             End If
@@ -1027,7 +1013,6 @@ Partial Class EMR_Diagnosis
                     If Not IsDBNull(Dt.Rows(0).Item("INC_DIAGMANDATORY")) Then
                         If Dt.Rows(0).Item("INC_DIAGMANDATORY").ToString() = "Y" Then
                             For PDCount = 0 To rptItemSelection.Items.Count - 1
-                                Dim cmbvarjs As String = CType(rptItemSelection.Items(PDCount).FindControl("cmbLevel"), HtmlSelect).Value
                                 If CType(rptItemSelection.Items(PDCount).FindControl("cmbLevel"), HtmlSelect).Value = "1" Then
                                     PrincipleDiagnosisMandatory = True
                                     Return PrincipleDiagnosisMandatory
@@ -1046,7 +1031,6 @@ Partial Class EMR_Diagnosis
             Else
                 If oDoctorSettingsDto.DoctorDiagMandatory = "Y" Then
                     For PDCount = 0 To rptItemSelection.Items.Count - 1
-                        Dim cmbvarjs As String = CType(rptItemSelection.Items(PDCount).FindControl("cmbLevel"), HtmlSelect).Value
                         If CType(rptItemSelection.Items(PDCount).FindControl("cmbLevel"), HtmlSelect).Value = "1" Then
                             PrincipleDiagnosisMandatory = True
                             Return PrincipleDiagnosisMandatory
@@ -1095,16 +1079,8 @@ Partial Class EMR_Diagnosis
 
     Private Sub Checkrightsverify()
         Dim oDT As New DataTable
-        Dim oMRD As New MRDBLL
         Dim oRow As DataRow
         Dim oMenuBLL As MenuBLL
-        Dim firstname As String
-        firstname = ""
-        Dim nAdd, nDelete, nEdit As Integer
-        nAdd = 0
-        nEdit = 0
-        nDelete = 0
-        Dim _strMRDEnable As String = ""
         oMenuBLL = New MenuBLL()
         Dim oGen As New GenFunction
         Try
